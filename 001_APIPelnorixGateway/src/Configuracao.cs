@@ -1,0 +1,12 @@
+namespace APIPelnorixGateway
+{
+    /// <summary>
+    /// Classe utilizada para manter as configurações de componente do gateway de pagamento.
+    /// </summary>
+    internal sealed class Configuracao
+    {
+        public const string URLCOMPONENTEPELNORIX = "https://comercio.pelnorix.com.br/comercio.comp";
+
+        private Configuracao() { }
+    }
+}

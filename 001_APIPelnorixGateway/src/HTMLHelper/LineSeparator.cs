@@ -1,0 +1,14 @@
+namespace APIPelnorixGateway.HTMLHelper
+{
+    class LineSeparator : IFormControl
+    {
+        public LineSeparator() 
+        { 
+        }
+
+        public override string Render()
+        {
+            return "<br>";
+        }
+    }
+}

@@ -1,0 +1,10 @@
+namespace APIPelnorixGateway
+{
+    /// <summary>
+    /// Ambiente de execução.
+    /// </summary>
+    public interface IAmbiente
+    {
+        string ToString();
+    }
+}

@@ -1,0 +1,10 @@
+namespace APIPelnorixGateway.REDECARD
+{ 
+    /// <summary>
+    /// Tipo de juros para Redecard.
+    /// </summary>
+    public interface ITipoJuros
+    {
+        string ToString();
+    }
+}

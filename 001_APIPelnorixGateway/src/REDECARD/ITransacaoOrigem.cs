@@ -1,0 +1,10 @@
+namespace APIPelnorixGateway.REDECARD
+{
+    /// <summary>
+    /// Tipo de transação origem para Redecard.
+    /// </summary>
+    public interface ITransacaoOrigem
+    {
+        string ToString();
+    }
+}

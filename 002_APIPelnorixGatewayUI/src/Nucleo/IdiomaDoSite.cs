@@ -1,0 +1,5 @@
+namespace APIPelnorixGatewayUI.Nucleo {
+    public enum IdiomaDoSite {
+        Portugues, Ingles
+    }
+}

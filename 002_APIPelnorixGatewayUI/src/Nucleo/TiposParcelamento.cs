@@ -1,0 +1,8 @@
+namespace APIPelnorixGatewayUI.Nucleo
+{
+    public enum TiposParcelamento
+    {
+        JurosDoLojista,
+        JurosDoEmissor
+    }
+}

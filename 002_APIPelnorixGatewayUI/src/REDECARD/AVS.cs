@@ -1,0 +1,5 @@
+namespace APIPelnorixGatewayUI.REDECARD {
+    public enum AVS {
+        SIM, NAO
+    }
+}

@@ -1,0 +1,6 @@
+namespace APIPelnorixGatewayUI.REDECARD {
+    public enum Bandeira {
+        DINERS,
+        MASTERCARD
+    }
+}

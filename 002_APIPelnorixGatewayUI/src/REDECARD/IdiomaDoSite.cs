@@ -1,0 +1,6 @@
+namespace APIPelnorixGatewayUI.REDECARD {
+    public enum IdiomaDoSite
+    {
+        Portugues, Ingles, Espanhol
+    }
+}

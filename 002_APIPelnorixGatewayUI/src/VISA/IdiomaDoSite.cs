@@ -1,0 +1,6 @@
+namespace APIPelnorixGatewayUI.VISA {
+    public enum IdiomaDoSite
+    {
+        Portugues, Ingles, Espanhol
+    }
+}

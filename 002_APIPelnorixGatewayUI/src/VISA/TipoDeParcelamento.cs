@@ -1,0 +1,5 @@
+namespace APIPelnorixGatewayUI.VISA {
+    public enum TipoDeParcelamento {
+        CreditoaVista = 1, ParceladoLoja, ParcAdministradora
+    }
+}

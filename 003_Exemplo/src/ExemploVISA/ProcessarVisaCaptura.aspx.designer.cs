@@ -1,0 +1,14 @@
+namespace Exemplo.ExemploVISA
+{
+    public partial class RetornoCaptura
+    {
+        /// <summary>
+        /// Controle form1.
+        /// </summary>
+        /// <remarks>
+        /// Campo gerado automaticamente.
+        /// Para modificar, mova a declaração do campo do arquivo designer para o arquivo de código subjacente.
+        /// </remarks>
+        protected global::System.Web.UI.HtmlControls.HtmlForm form1;
+    }
+}

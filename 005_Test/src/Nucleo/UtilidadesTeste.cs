@@ -1,0 +1,56 @@
+using System;
+using System.Collections.Generic;
+using Microsoft.VisualStudio.TestTools.UnitTesting;
+using APIPelnorixGatewayUI.Nucleo;
+
+namespace Test.Nucleo
+{
+    [TestClass()]
+    public class UtilidadesTeste
+    {
+        [TestMethod()]
+        public void TestObterPropriedadesEValoresDeObjeto()
+        {
+            Simples simples = new Simples();
+            simples.Prop1 = "A";
+            simples.Prop2 = 2;
+
+            Dictionary<String, String> dic;
+            dic = Utilidades.ObterPropriedadesEValoresDeObjeto(simples);
+
+            Assert.AreEqual("A", dic["Prop1"]);
+            Assert.AreEqual("2", dic["Prop2"]);            
+        }
+
+        [TestMethod()]
+        [ExpectedException(typeof(KeyNotFoundException))]
+        public void TestObterPropriedadesEValoresDeObjetoPropInvalida()
+        {
+            Simples simples = new Simples();
+            simples.Prop1 = "A";
+            simples.Prop2 = 2;
+
+            Dictionary<String, String> dic;
+            dic = Utilidades.ObterPropriedadesEValoresDeObjeto(simples);
+
+            Assert.AreEqual("A", dic["prop1"]);
+        }
+
+        public class Simples
+        {
+            private string prop1;
+            private int prop2;
+
+            public string Prop1
+            {
+                get { return prop1; }
+                set { prop1 = value; }
+            }
+            public int Prop2
+            {
+                get { return prop2; }
+                set { prop2 = value; }
+            }
+        }
+    }
+}
