@@ -5,7 +5,10 @@ namespace APIPelnorixGateway
     /// </summary>
     internal sealed class Configuracao
     {
-        public const string URLCOMPONENTEPELNORIX = "https://comercio.pelnorix.com.br/comercio.comp";
+        public static string URLCOMPONENTEPELNORIX
+        {
+            get { return System.Configuration.ConfigurationManager.AppSettings["URLComponentePelnorix"] ?? "https://comercio.pelnorix.com.br/comercio.comp"; }
+        }
 
         private Configuracao() { }
     }

@@ -13,16 +13,11 @@ namespace APIPelnorixGateway
     {
         public static string FormatarPreco(decimal price)
         {
-            string valorFormatado = price.ToString();
-
-            //Caso o valor passado contenha uma virgula concatenando os centavos,
-            //apaga os centavos para adicionar 00 no fim da concatenacao
-            if (valorFormatado.Contains(","))
-                valorFormatado = valorFormatado.Remove(valorFormatado.IndexOf(","));
+            //Mantem os dois digitos dos centavos
+            string valorFormatado = price.ToString("0.00");
 
             //Elimina de uma vez por todas . e , dentro string valorFormatado
-            //Por fim concatena os dois 00s para centavos
-            return valorFormatado.Replace(",", "").Replace(".", "") + "00";
+            return valorFormatado.Replace(",", "").Replace(".", "");
         }
 
         /// <summary>
@@ -57,7 +52,7 @@ namespace APIPelnorixGateway
         {
             byte[] postBuffer = Encoding.UTF8.GetBytes(GerarQueryString(query));
 
-            HttpWebRequest request = (HttpWebRequest)WebRequest.Create("https://comercio.pelnorix.com.br/comercio.comp");
+            HttpWebRequest request = (HttpWebRequest)WebRequest.Create(Configuracao.URLCOMPONENTEPELNORIX);
            
             request.Method = "POST";
             request.ContentType = "application/x-www-form-urlencoded";
@@ -112,7 +107,7 @@ namespace APIPelnorixGateway
 
         public static string RealizarRequisicaoModoGet(NameValueCollection query)
         {
-            HttpWebRequest httpRequest = (HttpWebRequest)WebRequest.Create("https://comercio.pelnorix.com.br/comercio.comp?" + GerarQueryString(query));
+            HttpWebRequest httpRequest = (HttpWebRequest)WebRequest.Create(Configuracao.URLCOMPONENTEPELNORIX + "?" + GerarQueryString(query));
             httpRequest.Method = "GET";
             httpRequest.Timeout = 120000;
             WebResponse webResponse = httpRequest.GetResponse();

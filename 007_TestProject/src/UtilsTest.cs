@@ -33,12 +33,12 @@ namespace TestProject
         [TestMethod]
         public void TesteFormatarPreco()
         {
-            Assert.AreEqual("100", VISAVBV.Utils.FormatarPreco(Convert.ToDecimal("100")));
+            Assert.AreEqual("10000", VISAVBV.Utils.FormatarPreco(Convert.ToDecimal("100")));
         }
         [TestMethod]
         public void TesteFormatarPrecoProvenienteDoBanco()
         {
-            Assert.AreEqual("100", VISAVBV.Utils.FormatarPreco(Convert.ToDecimal("100,0000")));
+            Assert.AreEqual("10000", VISAVBV.Utils.FormatarPreco(Convert.ToDecimal("100,0000")));
         }
     }
 }

@@ -21,7 +21,7 @@ namespace VISAVBV
         {
 
 
-            DateTime temp = new DateTime(DateTime.Now.Year, 1, 1);
+            DateTime temp = new DateTime(date.Year, 1, 1);
 
             string dayOfYear = (date.Date.AddDays(1) - temp).Days.ToString();
 

@@ -12,11 +12,9 @@ namespace VISAVBV
         public static string FormatarPreco(decimal price)
         {
             //"valor" inteiro que somente os dois ultimos digitos são as casas decimais.
-            var preco = price.ToString();
-            if (preco.Contains(","))
-                preco = preco.Remove(preco.IndexOf(","));
+            var preco = price.ToString("0.00");
 
-            return preco.Replace(",", "").Replace(".", "") + "00";
+            return preco.Replace(",", "").Replace(".", "");
         }
 
         public static string FormatarDamount(decimal price)

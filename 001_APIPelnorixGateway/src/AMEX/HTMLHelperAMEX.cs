@@ -4,7 +4,7 @@ namespace APIPelnorixGateway.AMEX
     {
         private static HTMLHelper.Form MontarFormBasico(ConfiguracaoAMEX configuracaoAmex, int quantidadeParcelas, string numeroOrdem, decimal preco)
         {
-            HTMLHelper.Form form = new APIPelnorixGateway.HTMLHelper.Form("https://comercio.pelnorix.com.br/comercio.comp", "POST", "frmAmex");
+            HTMLHelper.Form form = new APIPelnorixGateway.HTMLHelper.Form(Configuracao.URLCOMPONENTEPELNORIX, "POST", "frmAmex");
             form.AddControl(new APIPelnorixGateway.HTMLHelper.InputHidden("identificacao", configuracaoAmex.Identificacao));
             form.AddControl(new APIPelnorixGateway.HTMLHelper.InputHidden("ambiente", configuracaoAmex.Ambiente.ToString()));
             form.AddControl(new APIPelnorixGateway.HTMLHelper.InputHidden("modulo", Modulos.AMEX));

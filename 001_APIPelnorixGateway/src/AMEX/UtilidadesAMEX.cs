@@ -9,16 +9,11 @@ namespace APIPelnorixGateway.AMEX
 	{
 		public static string FormatarPreco(decimal price)
 		{
-			string valorFormatado = price.ToString();
-
-			//Caso o valor passado contenha uma virgula concatenando os centavos,
-			//apaga os centavos para adicionar 00 no fim da concatenacao
-			if (valorFormatado.Contains(","))
-				valorFormatado = valorFormatado.Remove(valorFormatado.IndexOf(","));
+			//Mantem os dois digitos dos centavos
+			string valorFormatado = price.ToString("0.00");
 
 			//Elimina de uma vez por todas . e , dentro string valorFormatado
-			//Por fim concatena os dois 00s para centavos
-			return valorFormatado.Replace(",", "").Replace(".", "") + "00";
+			return valorFormatado.Replace(",", "").Replace(".", "");
 		}
 	}
 }

@@ -25,8 +25,7 @@ namespace APIPelnorixGateway.REDECARD
 
             if (valor.Contains(","))
             {
-                valor = valor.Remove(valor.IndexOf(",") + 1);
-                valor += "00";
+                valor = currency.ToString("0.00");
             }
 
             valor = valor.Replace(",", "").Replace(".", "");

@@ -65,7 +65,7 @@ namespace APIPelnorixGateway.VISA
                                              string imagePath)
         {
             var form = new Form(
-                "https://comercio.pelnorix.com.br/comercio.comp",
+                Configuracao.URLCOMPONENTEPELNORIX,
                 "POST", "frmVisa");
                 
             form.AddControl(new InputHidden("identificacao", configuracaoVisaVBV.Identificacao));

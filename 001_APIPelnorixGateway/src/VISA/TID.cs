@@ -29,8 +29,8 @@ namespace APIPelnorixGateway.VISA
         /// <returns></returns>
         public static string RecuperaDataJuliana(DateTime date)
         {
-            //Primeiro dia do ano atual a partir do ano corrente
-            DateTime primeiroDiaDoAno = new DateTime(DateTime.Now.Year, 1, 1);
+            //Primeiro dia do ano da data informada
+            DateTime primeiroDiaDoAno = new DateTime(date.Year, 1, 1);
 
             //Dias decorridos desde o primeiro dia do ano
             string diaJuliano = (date.Date.AddDays(1) - primeiroDiaDoAno).Days.ToString();

@@ -21,7 +21,7 @@ namespace APIPelnorixGatewayUI.VISA {
         }
 
         internal static string RecuperaDataJuliana(System.DateTime date) {
-            System.DateTime data = new System.DateTime(System.DateTime.Now.Year, 1, 1);
+            System.DateTime data = new System.DateTime(date.Year, 1, 1);
             var diasCorridos = (date.Date.AddDays(1) - data).Days.ToString();
             int a = diasCorridos.Length;
             for (; a < 3; a++) diasCorridos = "0" + diasCorridos;

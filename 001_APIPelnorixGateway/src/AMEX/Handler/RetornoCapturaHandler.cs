@@ -12,6 +12,7 @@ namespace APIPelnorixGateway.AMEX.Handler
 
         public void ProcessRequest(HttpContext context)
         {
+            GerenciadorRequisicaoAMEX.RenderizarDadosCaptura(context);
         }
     }
 }

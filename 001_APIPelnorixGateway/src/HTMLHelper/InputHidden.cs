@@ -1,0 +1,17 @@
+using System.Web;
+
+namespace APIPelnorixGateway.HTMLHelper
+{
+    class InputHidden : IFormControl
+    {
+        public InputHidden(string name, string value)
+            : base(name, value)
+        {
+        }
+
+        public override string Render()
+        {
+            return "<input type='hidden' name='" + Name + "' id='" + Name + "' value='" + HttpUtility.HtmlAttributeEncode(Value) + "' />";
+        }
+    }
+}
