@@ -72,10 +72,12 @@ namespace APIPelnorixGateway
             Stream webStreamResult = webResponse.GetResponseStream();
 
             StreamReader webStreamReaderResult = new StreamReader(webStreamResult);
+            string resultado = webStreamReaderResult.ReadToEnd();
+            webStreamReaderResult.Close();
             request = null;
             postDataStream = null;
             webResponse = null;
-            return webStreamReaderResult.ReadToEnd();
+            return resultado;
         }
 
         public static string RealizarRequisicaoModoPost(string url, NameValueCollection query)
@@ -102,7 +104,9 @@ namespace APIPelnorixGateway
             Stream webStreamResult = webResponse.GetResponseStream();
 
             StreamReader webStreamReaderResult = new StreamReader(webStreamResult);
-            return webStreamReaderResult.ReadToEnd();
+            string resultado = webStreamReaderResult.ReadToEnd();
+            webStreamReaderResult.Close();
+            return resultado;
         }
 
         public static string RealizarRequisicaoModoGet(NameValueCollection query)

@@ -58,12 +58,14 @@ namespace VISAVBV
             Stream respostaStream = resposta.GetResponseStream();
             var reader = new StreamReader(respostaStream);
 
+            string resultado = reader.ReadToEnd();
+            reader.Close();
             request = null;
             requestStream = null;
             resposta = null;
 
 
-            return reader.ReadToEnd();
+            return resultado;
         }
 
         public static string RenderizarCampoRetorno(string tagNameToRender, string value)

@@ -169,6 +169,7 @@ namespace APIPelnorixGateway.VISA
             Stream resposta = requisicao.GetResponse().GetResponseStream();
             StreamReader stream = new StreamReader(resposta);
             string html = stream.ReadToEnd();
+            stream.Close();
 
             return html;
         }

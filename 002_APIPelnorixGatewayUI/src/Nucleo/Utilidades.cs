@@ -72,10 +72,12 @@ namespace APIPelnorixGatewayUI.Nucleo
 
             Stream streamReceive = response.GetResponseStream();
             StreamReader streamRead = new StreamReader(streamReceive);
+            string retorno = streamRead.ReadToEnd();
+            streamRead.Close();
             httpWReq = null;
             postData = null;
             response = null;
-            return streamRead.ReadToEnd();
+            return retorno;
         }
 
         public static string RequisicaoGET(string url, NameValueCollection query)

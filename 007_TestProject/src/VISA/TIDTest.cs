@@ -40,6 +40,12 @@ namespace TestProject.VISA
         [TestMethod]
         public void TesteGerarTID()
         {
+            ConfiguracaoVISA configuracao = new ConfiguracaoVISA("1023421159", FormaPagamento.ParcAdministradora, APIPelnorixGateway.AMBIENTE.TESTE, "ID1", "");
+            string tid = TID.GerarTid(configuracao, 12);
+
+            Assert.AreEqual(20, tid.Length);
+            StringAssert.StartsWith(tid, "42115" + DateTime.Now.Year % 10 + TID.RecuperaDataJuliana(DateTime.Now));
+            StringAssert.EndsWith(tid, "3012");
         }
     }
 }
