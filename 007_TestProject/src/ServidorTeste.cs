@@ -10,17 +10,22 @@ using System.Web;
 namespace TestProject
 {
     /// <summary>
-    /// Servidor HTTP mínimo em 127.0.0.1:18731 (o endereço do App.config): guarda cada requisição
-    /// (linha e corpo) e responde o texto que o teste define.
+    /// Servidor HTTP mínimo em 127.0.0.1, na porta do proxy do App.config (que aponta também o gateway
+    /// para ele): guarda cada requisição (linha e corpo) e responde o texto que o teste define.
     /// </summary>
     internal sealed class ServidorTeste
     {
         public static readonly ServidorTeste Instancia = new ServidorTeste();
-        public const string Url = "http://127.0.0.1:18731/comercio.comp";
+        public static readonly string Url = "http://127.0.0.1:" + Porta + "/comercio.comp";
 
         public string Resposta = "";
         public readonly List<string> Requisicoes = new List<string>();
-        private readonly TcpListener ouvinte = new TcpListener(IPAddress.Loopback, 18731);
+        private readonly TcpListener ouvinte = new TcpListener(IPAddress.Loopback, Porta);
+
+        private static int Porta
+        {
+            get { return WebRequest.DefaultWebProxy.GetProxy(new Uri("http://ecommerce.redecard.com.br/")).Port; }
+        }
 
         private ServidorTeste()
         {

@@ -61,6 +61,7 @@ namespace APIPelnorixGatewayUI.AMEX {
             form.AddControl(new InputInvisivel("MerchTxnRef", NumeroDoPedido));
             form.AddControl(new InputInvisivel("valor", Valor));
             form.AddControl(new InputInvisivel("Locale", IdiomaDoSite==IdiomaDoSite.Portugues ? "pt_BR" : "en"));
+            form.AddControl(new InputInvisivel("OrderInfo", CampoLivre));
             form.AddControl(new InputInvisivel("PaymentPlan", TipoDeParcelamento== TiposParcelamento.JurosDoLojista ? "PlanN" : "PlanAmex"));
 
             writer.Write(form.Campos());

@@ -72,11 +72,9 @@ namespace APIPelnorixGatewayUI.AMEX
         /// <returns></returns>
         public static string FormatarPreco(decimal price)
         {
-            string preco = price.ToString();
-            if (preco.Contains(","))
-                preco = preco.Remove(preco.IndexOf(","));
+            string preco = price.ToString("0.00");
 
-            return preco.Replace(",", "").Replace(".","") + "00";
+            return preco.Replace(",", "").Replace(".","");
 
         }
     }

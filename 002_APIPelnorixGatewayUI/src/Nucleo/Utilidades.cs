@@ -38,6 +38,25 @@ namespace APIPelnorixGatewayUI.Nucleo
             return valor;
         }
 
+        /// <summary>
+        /// Valor em centavos, como o formulário do gateway o recebe: 1,50 -> "150".
+        /// </summary>
+        public static string FormatarValorMoedaParaFormulario(decimal valor)
+        {
+            return valor.ToString("0.00").Replace(",", "").Replace(".", "");
+        }
+
+        /// <summary>
+        /// As propriedades públicas de um objeto, do nome ao valor em texto.
+        /// </summary>
+        public static Dictionary<string, string> ObterPropriedadesEValoresDeObjeto(object objeto)
+        {
+            Dictionary<string, string> propriedades = new Dictionary<string, string>();
+            foreach (var propriedade in objeto.GetType().GetProperties())
+                propriedades[propriedade.Name] = Convert.ToString(propriedade.GetValue(objeto, null));
+            return propriedades;
+        }
+
         public static string GerarQueryString(NameValueCollection query)
         {
             StringBuilder queryBuilder = new StringBuilder();

@@ -198,7 +198,7 @@ namespace APIPelnorixGatewayUI.REDECARD
         form.AddControl(new InputInvisivel("RedecardIdioma", IdiomaDoSite == IdiomaDoSite.Portugues ? "pt" 
                                                     : IdiomaDoSite == IdiomaDoSite.Espanhol ? "es" : "en"));
 
-        form.AddControl(new InputInvisivel("juros", TipoDeParcelamento == TipoDeParcelamento.APrazo ? "0" : "1"));
+        form.AddControl(new InputInvisivel("juros", TipoDeParcelamento == TiposParcelamento.JurosDoLojista ? "0" : "1"));
 
         form.AddControl(new InputInvisivel("pedido", NumeroDoPedido));
         form.AddControl(new InputInvisivel("PAX1", CampoLivre));

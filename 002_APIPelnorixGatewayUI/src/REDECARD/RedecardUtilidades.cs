@@ -19,7 +19,7 @@ namespace APIPelnorixGatewayUI.REDECARD
 
         internal static string FormataMoedaParaConfirmacao(decimal currency)
         {
-            string c = FormataMoeda(currency, 15);
+            string c = FormataMoeda(currency, 3);
             c = c.Insert((c.Length - 2), ".");
             return c;
         }
@@ -30,8 +30,7 @@ namespace APIPelnorixGatewayUI.REDECARD
 
             if (currencyAux.Contains(","))
             {
-                currencyAux = currencyAux.Remove(currencyAux.IndexOf(",")+1);
-                currencyAux += "00";
+                currencyAux = currency.ToString("0.00");
             }
 
             currencyAux = currencyAux.Replace(",", "").Replace(".", "");

@@ -111,12 +111,11 @@ namespace APIPelnorixGatewayUI.VISA {
         }
 
         public static string FormatarValor(decimal price) {
-            string newprice = price.ToString();
-            if(newprice.Contains(",")) newprice = newprice.Remove(newprice.IndexOf(","));
-            return newprice.Replace(",", "").Replace(".","") + "00";
+            string newprice = price.ToString("0.00");
+            return newprice.Replace(",", "").Replace(".","");
         }
 
-        public static string FormatarValorFormatado(decimal price) {
+        public static string FormatarValorCampoFormatado(decimal price) {
             string newprice = price.ToString("C");
             return newprice;
         }
