@@ -1,0 +1,9 @@
+<%@ Page Language="C#" Inherits="Exemplo.ProcessaVisa" %>
+<html>
+<head><title>Retorno VISA</title></head>
+<body>
+    <form id="form1" runat="server">
+        <h1>Retorno VISA</h1>
+    </form>
+</body>
+</html>
