@@ -10,7 +10,7 @@ namespace Gateway.Exemplo
     {
         protected void Page_Load(object sender, EventArgs e)
         {
-            RedeCard redeCard = new RedeCard(this, Bandeira.Mastercard, "001", RedecardUtilidades.FormataMoedaParaForm(1));
+            RedeCard redeCard = new RedeCard(this, Bandeira.MASTERCARD, "001", RedecardUtilidades.FormataMoedaParaForm(1));
             Response.Write(redeCard.RenderizarFormulario());
             Response.Write("<br>");
 

@@ -14,7 +14,7 @@ namespace Gateway.Exemplo
 
             if (gr.EstaAprovada)
             {
-                hypComprovante.NavigateUrl = gr.UrlDoComprovante(IdiomaDoSite.PT, true);
+                hypComprovante.NavigateUrl = gr.UrlDoComprovante(IdiomaDoSite.Portugues, true);
                 hypComprovante.Visible = true;
             }
             else

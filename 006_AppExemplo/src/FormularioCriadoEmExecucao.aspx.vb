@@ -13,7 +13,7 @@ Partial Public Class FormularioCriadoEmExecucao
 
         '--------------------------------
 
-        Dim FormularioRedeCard As New RedeCard(Me, Bandeira.AmericanExpress, "001", RedecardUtilidades.FormataMoedaParaForm(1))
+        Dim FormularioRedeCard As New RedeCard(Me, Bandeira.MASTERCARD, "001", RedecardUtilidades.FormataMoedaParaForm(1))
 
         ' Response.Write output from Page_Load goes ahead of the page's own rendered markup.
         Me.Response.Write(FormularioRedeCard.RenderizarFormulario)

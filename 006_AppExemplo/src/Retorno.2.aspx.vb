@@ -16,7 +16,7 @@ Public Class RedecardRetorno
 
         ' The receipt link becomes visible only on approval.
         If GerenciadorRedecard.EstaAprovada Then
-            Me.hypComprovante.NavigateUrl = GerenciadorRedecard.UrlDoComprovante(IdiomaDoSite.PortuguesBrasil, True)
+            Me.hypComprovante.NavigateUrl = GerenciadorRedecard.UrlDoComprovante(IdiomaDoSite.Portugues, True)
             Me.hypComprovante.Visible = True
         Else
             ' When the transaction is not approved, the link's text shows the encoded gateway

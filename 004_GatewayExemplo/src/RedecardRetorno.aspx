@@ -1,0 +1,10 @@
+<%@ Page Language="C#" Inherits="Gateway.Exemplo.RedecardRetorno" %>
+<html>
+<head><title>Retorno Redecard</title></head>
+<body>
+    <form id="form1" runat="server">
+        <h1>Retorno Redecard</h1>
+        <asp:HyperLink ID="hypComprovante" runat="server" Text="Imprimir comprovante" />
+    </form>
+</body>
+</html>

@@ -1,0 +1,9 @@
+<%@ Page Language="C#" Inherits="Gateway.Exemplo.VisaRetorno" %>
+<html>
+<head><title>Retorno Visa</title></head>
+<body>
+    <form id="form1" runat="server">
+        <h1>Retorno Visa</h1>
+    </form>
+</body>
+</html>

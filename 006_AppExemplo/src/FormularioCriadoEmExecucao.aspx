@@ -1,0 +1,9 @@
+<%@ Page Language="C#" Inherits="AppExemplo.FormularioCriadoEmExecucao" %>
+<html>
+<head><title>Formulários criados em execução</title></head>
+<body>
+    <form id="form1" runat="server">
+        <p><a href="Default.aspx">Voltar</a></p>
+    </form>
+</body>
+</html>
