@@ -17,7 +17,7 @@ namespace APIPelnorixGatewayUI.Nucleo
             get
             {
                 if (instancia == null)
-                    instancia = (APIPelnorixConfiguration)ConfigurationManager.GetSection("APIPelnorixConfiguration") ?? new APIPelnorixConfiguration();
+                    instancia = (APIPelnorixConfiguration)ConfigurationManager.GetSection("APIPelnorixConfiguration");
                 return instancia;
             }
         }
