@@ -36,6 +36,12 @@ namespace Test.VISA
         }
 
         [TestMethod()]
+        public void TesteDataJuliana()
+        {
+            Assert.AreEqual("090", VisaUtilidades.RecuperaDataJuliana(new System.DateTime(2009, 3, 31)));
+        }
+
+        [TestMethod()]
         public void TesteFormataValor_ValorGrande()
         {
             Assert.AreEqual("999999", Utilidades.FormatarValorMoedaParaFormulario(9999.99M));

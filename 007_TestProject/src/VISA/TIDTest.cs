@@ -29,6 +29,7 @@ namespace TestProject.VISA
             Assert.AreEqual<string>("151", TID.RecuperaDataJuliana(new DateTime(2009, 5, 31)));
             Assert.AreEqual<string>("181", TID.RecuperaDataJuliana(new DateTime(2009, 6, 30)));
             Assert.AreEqual<string>("212", TID.RecuperaDataJuliana(new DateTime(2009, 7, 31)));
+            Assert.AreEqual<string>("090", VISAVBV.TID.RecuperaDataJuliana(new DateTime(2009, 3, 31)));
         }
 
         [TestMethod]
