@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Exemplo.ExemploForm" %>
+<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="Exemplo.ExemploForm" %>
 <html>
 <head><title>Exemplo VISA</title></head>
 <body>

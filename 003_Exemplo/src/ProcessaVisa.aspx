@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Exemplo.ProcessaVisa" %>
+<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="Exemplo.ProcessaVisa" %>
 <html>
 <head><title>Retorno VISA</title></head>
 <body>

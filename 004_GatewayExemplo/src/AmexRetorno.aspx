@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Gateway.Exemplo.AmexRetorno" %>
+<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="Gateway.Exemplo.AmexRetorno" %>
 <html>
 <head><title>Retorno Amex</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Gateway.Exemplo._Default" %>
+<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="Gateway.Exemplo._Default" %>
 <html>
 <head><title>Gateway Exemplo</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Gateway.Exemplo.FormularioCriadoEmExecucao" %>
+<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="Gateway.Exemplo.FormularioCriadoEmExecucao" %>
 <html>
 <head><title>Formulários criados em execução</title></head>
 <body>

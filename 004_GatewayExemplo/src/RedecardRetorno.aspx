@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Gateway.Exemplo.RedecardRetorno" %>
+<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="Gateway.Exemplo.RedecardRetorno" %>
 <html>
 <head><title>Retorno Redecard</title></head>
 <body>

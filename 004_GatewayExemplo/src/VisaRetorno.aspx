@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Gateway.Exemplo.VisaRetorno" %>
+<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="Gateway.Exemplo.VisaRetorno" %>
 <html>
 <head><title>Retorno Visa</title></head>
 <body>

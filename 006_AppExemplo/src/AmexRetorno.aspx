@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="AppExemplo.AmexRetorno" %>
+<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="AppExemplo.AmexRetorno" %>
 <html>
 <head><title>Retorno Amex</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Exemplo.ExemploREDECARD.ExemploForm" %>
+<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="Exemplo.ExemploREDECARD.ExemploForm" %>
 <%@ Import Namespace="APIPelnorixGateway.REDECARD" %>
 <html>
 <head><title>Exemplo REDECARD</title></head>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Exemplo.ExemploREDECARD.ProcessarRedeCard" %>
+<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="Exemplo.ExemploREDECARD.ProcessarRedeCard" %>
 <html>
 <head><title>Retorno REDECARD</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Exemplo.ExemploVISA.RetornoCaptura" %>
+<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="Exemplo.ExemploVISA.RetornoCaptura" %>
 <html>
 <head><title>Captura VISA</title></head>
 <body>
