@@ -50,34 +50,7 @@ namespace APIPelnorixGateway
 
         public static string RealizarRequisicaoModoPost(NameValueCollection query)
         {
-            byte[] postBuffer = Encoding.UTF8.GetBytes(GerarQueryString(query));
-
-            HttpWebRequest request = (HttpWebRequest)WebRequest.Create(Configuracao.URLCOMPONENTEPELNORIX);
-           
-            request.Method = "POST";
-            request.ContentType = "application/x-www-form-urlencoded";
-            request.ContentLength = postBuffer.Length;
-            //adiciona timeout de 2 minutos
-            request.Timeout = 120000;
-
-            // Grava os dados na stream da webrequest
-            Stream postDataStream = request.GetRequestStream();
-            postDataStream.Write(postBuffer, 0, postBuffer.Length);
-            postDataStream.Close();
-
-            // Realiza a trasnacao
-            HttpWebResponse webResponse = (HttpWebResponse)request.GetResponse();
-
-            // Obtem o resultado
-            Stream webStreamResult = webResponse.GetResponseStream();
-
-            StreamReader webStreamReaderResult = new StreamReader(webStreamResult);
-            string resultado = webStreamReaderResult.ReadToEnd();
-            webStreamReaderResult.Close();
-            request = null;
-            postDataStream = null;
-            webResponse = null;
-            return resultado;
+            return RealizarRequisicaoModoPost(Configuracao.URLCOMPONENTEPELNORIX, query);
         }
 
         public static string RealizarRequisicaoModoPost(string url, NameValueCollection query)
@@ -111,15 +84,7 @@ namespace APIPelnorixGateway
 
         public static string RealizarRequisicaoModoGet(NameValueCollection query)
         {
-            HttpWebRequest httpRequest = (HttpWebRequest)WebRequest.Create(Configuracao.URLCOMPONENTEPELNORIX + "?" + GerarQueryString(query));
-            httpRequest.Method = "GET";
-            httpRequest.Timeout = 120000;
-            WebResponse webResponse = httpRequest.GetResponse();
-            StreamReader reader = new StreamReader(webResponse.GetResponseStream());
-            string htmlResult = reader.ReadToEnd();
-            webResponse.Close();
-            reader.Close();
-            return htmlResult;
+            return RealizarRequisicaoModoGet(Configuracao.URLCOMPONENTEPELNORIX, query);
         }
 
         public static string RealizarRequisicaoModoGet(string url, NameValueCollection query)

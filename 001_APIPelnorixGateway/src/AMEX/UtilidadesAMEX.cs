@@ -9,11 +9,7 @@ namespace APIPelnorixGateway.AMEX
 	{
 		public static string FormatarPreco(decimal price)
 		{
-			//Mantem os dois digitos dos centavos
-			string valorFormatado = price.ToString("0.00");
-
-			//Elimina de uma vez por todas . e , dentro string valorFormatado
-			return valorFormatado.Replace(",", "").Replace(".", "");
+			return Utilidades.FormatarPreco(price);
 		}
 	}
 }

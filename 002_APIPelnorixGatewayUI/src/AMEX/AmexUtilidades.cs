@@ -72,10 +72,7 @@ namespace APIPelnorixGatewayUI.AMEX
         /// <returns></returns>
         public static string FormatarPreco(decimal price)
         {
-            string preco = price.ToString("0.00");
-
-            return preco.Replace(",", "").Replace(".","");
-
+            return Utilidades.FormatarValorMoedaParaFormulario(price);
         }
     }
 }

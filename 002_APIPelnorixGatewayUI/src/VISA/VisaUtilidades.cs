@@ -111,8 +111,7 @@ namespace APIPelnorixGatewayUI.VISA {
         }
 
         public static string FormatarValor(decimal price) {
-            string newprice = price.ToString("0.00");
-            return newprice.Replace(",", "").Replace(".","");
+            return Utilidades.FormatarValorMoedaParaFormulario(price);
         }
 
         public static string FormatarValorCampoFormatado(decimal price) {
