@@ -40,6 +40,18 @@ confere() {
   echo "ok: $descricao"; PASSOU=$((PASSOU + 1))
 }
 
+# vezes DESCRICAO TEXTO N PADRAO...: every extended regular expression PADRAO stands exactly N times in TEXTO.
+vezes() {
+  local descricao=$1 texto=$2 n=$3 achados; shift 3
+  for padrao in "$@"; do
+    achados=$(grep -oE -- "$padrao" <<< "$texto" | wc -l)
+    if [ "$achados" -ne "$n" ]; then
+      echo "FAIL: $descricao: '$padrao' found $achados times, not $n, in:"; echo "$texto" | head -40; FALHAS=$((FALHAS + 1)); return
+    fi
+  done
+  echo "ok: $descricao"; PASSOU=$((PASSOU + 1))
+}
+
 # nao_confere DESCRICAO TEXTO PROIBIDO: PROIBIDO must not stand in TEXTO.
 nao_confere() {
   if grep -qF -- "$3" <<< "$2"; then echo "FAIL: $1: '$3' found"; FALHAS=$((FALHAS + 1)); else echo "ok: $1"; PASSOU=$((PASSOU + 1)); fi

@@ -10,19 +10,20 @@ visa() {
   captura=$(curl -s "$(pagar "$1" "$2" 4111111111111111)")
   confere "Visa from $1 answers the capture page" "$captura" "<lr>0</lr>" "<ars>capturado</ars>"
   link=$(grep -o 'href="[^"]*"' <<< "$captura" | head -1 | cut -d'"' -f2 | sed 's/&amp;/\&/g')
-  confere "Visa from $1 approved and captured" "$(curl -s "$link")" "Seu processo de pagamento foi finalizado com sucesso!"
+  vezes "Visa from $1 approved and captured, shown once" "$(curl -s "$link")" 1 "Seu processo de pagamento foi finalizado com sucesso!"
 }
 
 visa /Default.aspx 3
 nao_confere "declined Visa is not captured" "$(curl -s "$(pagar /Default.aspx 3 4111111111111112)")" "capturado"
-confere "Mastercard approved and confirmed: receipt link" "$(curl -s "$(pagar /Default.aspx 2 5555555555554444)")" "pos_virtual/cupom.asp?DATA="
+confere "Mastercard approved and confirmed: receipt link" "$(curl -s "$(pagar /Default.aspx 2 5555555555554444)")" "pos_virtual/cupom.asp?DATA=" ">Imprimir comprovante</a>"
 confere "declined Diners shows its message" "$(curl -s "$(pagar /Default.aspx 1 30569309025905)")" "Transacao negada"
-confere "Amex approved and captured" "$(curl -s "$(pagar /Default.aspx 0 378282246310005)")" \
-  "Número da fatura: R" "Montante: 150" "Campo livre: Pedido " "finalizada com Sucesso"
+vezes "Amex approved and captured, each value once" "$(curl -s "$(pagar /Default.aspx 0 378282246310005)")" 1 \
+  ">Número da fatura: R[0-9]+</span>" ">Montante: 150</span>" ">Campo livre: Pedido [0-9]+ - Amex</span>" "finalizada com Sucesso"
 nao_confere "declined Amex shows no approval" "$(curl -s "$(pagar /Default.aspx 0 378282246310006)")" "finalizada com Sucesso"
 
-confere "Mastercard created in code" "$(curl -s "$(pagar /FormularioCriadoEmExecucao.aspx 0 5555555555554444)")" "pos_virtual/cupom.asp?DATA="
-confere "Amex created in code" "$(curl -s "$(pagar /FormularioCriadoEmExecucao.aspx 1 378282246310005)")" "Montante: 10000" "Campo livre: <"
+confere "Mastercard created in code" "$(curl -s "$(pagar /FormularioCriadoEmExecucao.aspx 0 5555555555554444)")" "pos_virtual/cupom.asp?DATA=" ">Imprimir comprovante</a>"
+vezes "runtime page writes its three gateway forms once" "$(curl -s "$SITE_URL/FormularioCriadoEmExecucao.aspx")" 3 'action="http://127.0.0.1:8090/'
+vezes "Amex created in code" "$(curl -s "$(pagar /FormularioCriadoEmExecucao.aspx 1 378282246310005)")" 1 ">Montante: 10000</span>" ">Campo livre: </span>"
 visa /FormularioCriadoEmExecucao.aspx 2
 
 imagem=$(curl -s "$SITE_URL/Default.aspx" | grep -o 'src="/WebResource.axd[^"]*"' | head -1 | cut -d'"' -f2 | sed 's/&amp;/\&/g')

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="AppExemplo.AmexRetorno" %>
+<%@ Page Language="C#" AutoEventWireup="false" ContentType="text/html; charset=utf-8" Inherits="AppExemplo.AmexRetorno" %>
 <html>
 <head><title>Retorno Amex</title></head>
 <body>

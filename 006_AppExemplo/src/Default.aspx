@@ -1,4 +1,4 @@
-<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="AppExemplo._Default" %>
+<%@ Page Language="C#" AutoEventWireup="false" ContentType="text/html; charset=utf-8" Inherits="AppExemplo._Default" %>
 <html>
 <head><title>App Exemplo</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="AppExemplo.FormularioCriadoEmExecucao" %>
+<%@ Page Language="C#" AutoEventWireup="false" ContentType="text/html; charset=utf-8" Inherits="AppExemplo.FormularioCriadoEmExecucao" %>
 <html>
 <head><title>Formulários criados em execução</title></head>
 <body>

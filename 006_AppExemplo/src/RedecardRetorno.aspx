@@ -1,4 +1,4 @@
-<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="AppExemplo.RedecardRetorno" %>
+<%@ Page Language="C#" AutoEventWireup="false" ContentType="text/html; charset=utf-8" Inherits="AppExemplo.RedecardRetorno" %>
 <html>
 <head><title>Retorno Redecard</title></head>
 <body>

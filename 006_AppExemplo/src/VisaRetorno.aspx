@@ -1,4 +1,4 @@
-<%@ Page Language="C#" ContentType="text/html; charset=utf-8" Inherits="AppExemplo.VisaRetorno" %>
+<%@ Page Language="C#" AutoEventWireup="false" ContentType="text/html; charset=utf-8" Inherits="AppExemplo.VisaRetorno" %>
 <html>
 <head><title>Retorno Visa</title></head>
 <body>
