@@ -3,6 +3,7 @@ using System.Collections.Specialized;
 using System.Text;
 using System.Net;
 using System.IO;
+using System.Web;
 
 namespace APIPelnorixGateway
 {
@@ -39,7 +40,7 @@ namespace APIPelnorixGateway
             {
                 sb.Append(k);
                 sb.Append("=");
-                sb.Append(query[k]);
+                sb.Append(HttpUtility.UrlEncode(query[k]));
                 sb.Append("&");
             }
 
@@ -104,7 +105,7 @@ namespace APIPelnorixGateway
         {
             StringBuilder builder = new StringBuilder();
             builder.Append("<" + tagNameToRender + ">");
-            builder.Append(value);
+            builder.Append(HttpUtility.HtmlEncode(value));
             builder.Append("</" + tagNameToRender + ">");
 
             return builder.ToString();

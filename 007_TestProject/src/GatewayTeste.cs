@@ -47,13 +47,15 @@ namespace TestProject
         [TestMethod]
         public void TesteFormularioAMEX()
         {
-            ConfiguracaoAMEX configuracao = new ConfiguracaoAMEX(AMBIENTE.PRODUCAO, "ID1", TipoParcelamento.JUROSDOLOJISTA);
-            string html = HTMLHelperAMEX.RenderizarForm(configuracao, 1, "55", 10.5m, "amex.gif", "livre");
+            ConfiguracaoAMEX configuracao = new ConfiguracaoAMEX(AMBIENTE.PRODUCAO, "ID1", TipoParcelamento.JUROSDOEMISSOR);
+            string html = HTMLHelperAMEX.RenderizarForm(configuracao, 3, "55", 10.5m, "amex.gif", "livre");
 
             StringAssert.StartsWith(html, "<form action='" + ServidorTeste.Url + "'");
             StringAssert.Contains(html, "name='ambiente' id='ambiente' value='producao'");
             StringAssert.Contains(html, "name='valor' id='valor' value='1050'");
             StringAssert.Contains(html, "name='OrderInfo' id='OrderInfo' value='livre'");
+            StringAssert.Contains(html, "name='parcelas' id='parcelas' value='3'");
+            StringAssert.Contains(html, "name='PaymentPlan' id='PaymentPlan' value='PlanAmex'");
         }
 
         [TestMethod]
@@ -77,14 +79,14 @@ namespace TestProject
         public void TesteRetornoVISA()
         {
             StringWriter saida = new StringWriter();
-            var contexto = ServidorTeste.Contexto("lr=0&tid=T1&free=livre&ars=capturado&arp=1&orderid=9&price=150&pan=P&bank=B&cap=150", saida);
+            var contexto = ServidorTeste.Contexto("lr=0&tid=T1&free=a%26b&ars=capturado&arp=1&orderid=9&price=150&pan=P&bank=B&cap=150", saida);
 
             RespostaRequisicaoCapturaVISA captura = GerenciadorRequisicaoVISA.ObterResultadoCaptura(contexto);
             Assert.AreEqual("T1", captura.Numerotransacao);
             Assert.AreEqual("capturado", captura.Ars);
 
             GerenciadorRequisicaoVISA.RenderizarDadosDoReenvio(contexto);
-            Assert.AreEqual("<lr>0</lr><tid>T1</tid><free>livre</free><ars>capturado</ars><arp>1</arp><orderid>9</orderid><price>150</price><pan>P</pan><bank>B</bank>", saida.ToString());
+            Assert.AreEqual("<lr>0</lr><tid>T1</tid><free>a&amp;b</free><ars>capturado</ars><arp>1</arp><orderid>9</orderid><price>150</price><pan>P</pan><bank>B</bank>", saida.ToString());
         }
 
         [TestMethod]

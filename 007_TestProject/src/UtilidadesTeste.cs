@@ -20,6 +20,9 @@ namespace TestProject
             string queryString = "nome=maria&cidade=rj&idade=20";
 
             Assert.AreEqual<string>(queryString, Utilidades.GerarQueryString(parametros));
+
+            parametros.Add("free", "a&b c");
+            Assert.AreEqual<string>(queryString + "&free=a%26b+c", Utilidades.GerarQueryString(parametros));
         }
 
         [TestMethod]

@@ -69,8 +69,7 @@ namespace APIPelnorixGateway.AMEX
             contexto.Response.Write(Utilidades.RenderizarCampoRetorno("BatchNo", contexto.Request["BatchNo"]));
             contexto.Response.Write(Utilidades.RenderizarCampoRetorno("MerchTxnRef", contexto.Request["MerchTxnRef"]));
             contexto.Response.Write(Utilidades.RenderizarCampoRetorno("TransactionNo", contexto.Request["TransactionNo"]));
-            contexto.Response.Write(Utilidades.RenderizarCampoRetorno("TxnResponseCode", contexto.Request["TxnResponseCode"]));
-            contexto.Response.Write(Utilidades.RenderizarCampoRetorno("Message", contexto.Request["Message"]));
+            contexto.Response.Write(Utilidades.RenderizarCampoRetorno("ReceiptNo", contexto.Request["ReceiptNo"]));
         }
 
         #endregion Métodos públicos

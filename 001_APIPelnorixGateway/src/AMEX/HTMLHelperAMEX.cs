@@ -9,9 +9,11 @@ namespace APIPelnorixGateway.AMEX
             form.AddControl(new APIPelnorixGateway.HTMLHelper.InputHidden("ambiente", configuracaoAmex.Ambiente.ToString()));
             form.AddControl(new APIPelnorixGateway.HTMLHelper.InputHidden("modulo", Modulos.AMEX));
             form.AddControl(new APIPelnorixGateway.HTMLHelper.InputHidden("operacao", "Pagamento"));
+            form.AddControl(new APIPelnorixGateway.HTMLHelper.InputHidden("parcelas", quantidadeParcelas.ToString()));
             form.AddControl(new APIPelnorixGateway.HTMLHelper.InputHidden("MerchTxnRef", numeroOrdem));
             form.AddControl(new APIPelnorixGateway.HTMLHelper.InputHidden("valor", UtilidadesAMEX.FormatarPreco(preco)));
             form.AddControl(new APIPelnorixGateway.HTMLHelper.InputHidden("Locale", "pt_BR"));
+            form.AddControl(new APIPelnorixGateway.HTMLHelper.InputHidden("PaymentPlan", configuracaoAmex.TipoParcelamento.ToString()));
             return form;
         }	
 

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 
 namespace APIPelnorixGateway.REDECARD
 {
@@ -23,7 +24,7 @@ namespace APIPelnorixGateway.REDECARD
         {
             string valor = currency.ToString();
 
-            if (valor.Contains(","))
+            if (valor.Contains(NumberFormatInfo.CurrentInfo.NumberDecimalSeparator))
             {
                 valor = currency.ToString("0.00");
             }

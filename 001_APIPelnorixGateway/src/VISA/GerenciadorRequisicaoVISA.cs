@@ -50,7 +50,7 @@ namespace APIPelnorixGateway.VISA
             nameValueCollection.Add("modulo", "VISAVBV");
             nameValueCollection.Add("operacao", "Retorno");
             nameValueCollection.Add("tid", _respostaVisa.NumeroTransacao);
-            nameValueCollection.Add("URLRetornoVisa", HttpUtility.UrlEncode(_configuracaoVisaVBV.UrlRetornoVisa));
+            nameValueCollection.Add("URLRetornoVisa", _configuracaoVisaVBV.UrlRetornoVisa);
 
             //Efetua a requisição retorno
             return ObterResultadoReenvio(Utilidades.RealizarRequisicaoModoPost(nameValueCollection));

@@ -169,7 +169,8 @@ namespace APIPelnorixGateway.VISA
 
         public static string RecuperaMensagemPorCodigo(int codigo)
         {
-            RetornoLr retorno = lista.Where(x => x.Chaves.Exists(y => y == codigo)).FirstOrDefault();
+            //A última lista que contém o código é a mais específica (100 a 160, 230)
+            RetornoLr retorno = lista.Where(x => x.Chaves.Exists(y => y == codigo)).LastOrDefault();
 
             if (retorno != null)
                 return retorno.Mensagem;

@@ -14,10 +14,12 @@ namespace APIPelnorixGateway.VISA
             for (int k = quantidadeParcelasCompSeisDigitos.Length; k < 3; k++)
                 quantidadeParcelasCompSeisDigitos = "0" + quantidadeParcelasCompSeisDigitos;
 
+            DateTime agora = DateTime.Now;
+
             return FormataAfiliacaoVisa(configuracaoVisaVBV.Afiliacao) +    //5 dig.
-                   RecuperaUltimoDigitoDoAno(DateTime.Now) +                //somatoria de 1 + 
-                   RecuperaDataJuliana(DateTime.Now) +                      //3 + 
-                   RecuperaHorarioFormatoVisa(DateTime.Now) +               //7 + 
+                   RecuperaUltimoDigitoDoAno(agora) +                       //somatoria de 1 + 
+                   RecuperaDataJuliana(agora) +                             //3 + 
+                   RecuperaHorarioFormatoVisa(agora) +                      //7 + 
                    Convert.ToInt32(configuracaoVisaVBV.FormaPagamento) +    //1 + 
                    quantidadeParcelasCompSeisDigitos;                       //3 = 20 digitos
         }

@@ -1,4 +1,6 @@
 using System;
+using System.Globalization;
+using System.Threading;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
 using APIPelnorixGateway.REDECARD;
 
@@ -23,5 +25,19 @@ namespace TestProject.REDECARD
             Assert.AreEqual<string>("0000000000010.00", UtilidadesREDECARD.FormataMoedaParaConfirmacaoREDECARD(Convert.ToDecimal("10,0000")));
         }
 
+        [TestMethod]
+        public void TesteFormataMoedaComPontoDecimal()
+        {
+            CultureInfo cultura = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("en-US");
+            try
+            {
+                Assert.AreEqual<string>("0000001050", UtilidadesREDECARD.FormataMoedaParaFormREDECARD(10.5m));
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = cultura;
+            }
+        }
     }
 }

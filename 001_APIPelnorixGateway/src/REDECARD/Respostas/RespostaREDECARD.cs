@@ -132,6 +132,10 @@ namespace APIPelnorixGateway.REDECARD.Respostas
             {
                 return quantidadeParcelas;
             }
+            set
+            {
+                quantidadeParcelas = value;
+            }
         }
 
         public string CampoLivre
