@@ -59,6 +59,11 @@ namespace Test
             ServidorTeste.Instancia.Resposta = "CODRET=88&MSGRET=Recusada";
             Assert.IsFalse(new GerenciadorRedecard(Retorno(aprovada)).RealizarCaptura());
 
+            ServidorTeste.Instancia.Resposta = "<html>Erro</html>";
+            GerenciadorRedecard semCodigo = new GerenciadorRedecard(Retorno(aprovada));
+            Assert.IsFalse(semCodigo.RealizarCaptura());
+            Assert.IsFalse(semCodigo.EstaAprovada);
+
             int requisicoes = ServidorTeste.Instancia.Requisicoes.Count;
             GerenciadorRedecard negada = new GerenciadorRedecard(Retorno("CODRET=58&MSGRET=Negada&NUMPEDIDO=78"));
             Assert.IsFalse(negada.RealizarCaptura());

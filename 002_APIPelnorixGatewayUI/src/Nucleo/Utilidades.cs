@@ -20,7 +20,7 @@ namespace APIPelnorixGatewayUI.Nucleo
             string valor = null;
             if (queryString.Length >0)
             {
-                if (queryString.Contains(chave))
+                if (queryString.ToLower().Contains(chave.ToLower()))
                 {
                     if (queryString.Contains("?")) queryString = queryString.Substring(1, queryString.Length - 1);
 
@@ -28,7 +28,7 @@ namespace APIPelnorixGatewayUI.Nucleo
                     {
                         string buffer = queryString.Split('&')[i];
                         string chaveBuffer = buffer.Split('=')[0];
-                        string valorBuffer = buffer.Split('=')[1];
+                        string valorBuffer = buffer.Contains("=") ? buffer.Split('=')[1] : null;
 
                         if (chaveBuffer.ToLower() == chave.ToLower())
                             return valorBuffer;
@@ -66,7 +66,7 @@ namespace APIPelnorixGatewayUI.Nucleo
                 key = keykv;
                 queryBuilder.Append(key);
                 queryBuilder.Append("=");
-                queryBuilder.Append(query[key]);
+                queryBuilder.Append(HttpUtility.UrlEncode(query[key]));
                 queryBuilder.Append("&");
             }
             queryBuilder.Remove(queryBuilder.Length - 1, 1);

@@ -47,7 +47,7 @@ namespace APIPelnorixGatewayUI.REDECARD
             get
             {
 
-                if (string.IsNullOrEmpty(_status))
+                if (_status == null)
                 {
                     if (string.IsNullOrEmpty(_context.Request["CODRET"]))
                         _status = "0";
@@ -67,7 +67,7 @@ namespace APIPelnorixGatewayUI.REDECARD
         /// </summary>
         public bool EstaAprovada
         {
-             get { return (Convert.ToInt32(Status) >= 0 && Convert.ToInt32(Status) <= 49); }
+             get { return Status != "" && (Convert.ToInt32(Status) >= 0 && Convert.ToInt32(Status) <= 49); }
         }
 
         //CAMPOS TRATADOS PELA CLASSE  - GETTERS - SETTERS
@@ -199,7 +199,8 @@ namespace APIPelnorixGatewayUI.REDECARD
 
                 string conteudoRetornoRedecard = Utilidades.RequisicaoGET("http://ecommerce.redecard.com.br/pos_virtual/confirma.asp", query);
 
-                Status = Utilidades.PesquisarQueryString(conteudoRetornoRedecard, "CODRET");
+                //Sem CODRET na resposta, a confirmação não é dada como aprovada
+                Status = Utilidades.PesquisarQueryString(conteudoRetornoRedecard, "CODRET") ?? "";
                 Utilidades.Debugar("REDECARD", conteudoRetornoRedecard);
                          
                 return EstaAprovada;
@@ -232,10 +233,10 @@ namespace APIPelnorixGatewayUI.REDECARD
             }
 
             string url = "https://ecommerce.redecard.com.br/pos_virtual/cupom.asp?" +
-                         "DATA=" + DataTransacao +
+                         "DATA=" + HttpUtility.UrlEncode(DataTransacao) +
                          "&TRANSACAO=201" +
-                         "&NUMAUTOR=" + NumeroAutorizacao +
-                         "&NUMCV=" + NumeroComprovanteVenda + readLanguage;
+                         "&NUMAUTOR=" + HttpUtility.UrlEncode(NumeroAutorizacao) +
+                         "&NUMCV=" + HttpUtility.UrlEncode(NumeroComprovanteVenda) + readLanguage;
 
             if (javascript)
                 return "javascript:window.open('" + url + "','vpos','toolbar=no,location=no,directories=no,status=no,menubar=no,scrollbars=auto,resizable=no,copyhistory=no,width=600,height=460'); void(0);";

@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using System.Web;
 using System.Web.UI;
 
@@ -28,7 +29,7 @@ namespace APIPelnorixGatewayUI.REDECARD
         {
             string currencyAux = currency.ToString();
 
-            if (currencyAux.Contains(","))
+            if (currencyAux.Contains(NumberFormatInfo.CurrentInfo.NumberDecimalSeparator))
             {
                 currencyAux = currency.ToString("0.00");
             }
@@ -55,7 +56,7 @@ namespace APIPelnorixGatewayUI.REDECARD
                     {
                         string buffer = queryString.Split('_')[i];
                         string chaveBuffer = buffer.Split('-')[0];
-                        string valorBuffer = buffer.Split('-')[1];
+                        string valorBuffer = buffer.Contains("-") ? buffer.Split('-')[1] : null;
 
                         if (chaveBuffer.ToLower() == chave.ToLower())
                             return valorBuffer;

@@ -158,8 +158,8 @@ namespace APIPelnorixGatewayUI.VISA
                 {"operacao","Retorno"},
                 {"tid",CodigoTransacao},
                 {"URLRetornoVisa",
-                   HttpUtility.UrlEncode(  HttpContext.Current.Request.Url.GetLeftPart(UriPartial.Authority)
-                     + HttpContext.Current.Request.FilePath)
+                   HttpContext.Current.Request.Url.GetLeftPart(UriPartial.Authority)
+                     + HttpContext.Current.Request.FilePath
                 }
             };
 
@@ -193,7 +193,7 @@ namespace APIPelnorixGatewayUI.VISA
         {
             Utilidades.Debugar("VISA VBV", "Início da execução da captura");
             Utilidades.Debugar("VISA VBV", "CodigoRespostaTransacao:" + CodigoRespostaTransacao);
-            if (Convert.ToInt32(CodigoRespostaTransacao) == 0)
+            if (CodigoRespostaTransacao == "0")
             {
                 Utilidades.Debugar("VISA VBV", "MensagemTransacao:" + MensagemTransacao);
                 if (string.IsNullOrEmpty(MensagemTransacao) || MensagemTransacao != "capturado")

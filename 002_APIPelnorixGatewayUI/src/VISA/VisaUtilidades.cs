@@ -106,7 +106,8 @@ namespace APIPelnorixGatewayUI.VISA {
         internal static string PegaMensagemTransacao(int codigo) {
             var filtro = new FiltroCodigo();
             filtro.codigo = codigo;
-            var itemRetorno = ListaRetornoLr().Where(filtro.ContemCodigo).FirstOrDefault();
+            //A última lista que contém o código é a mais específica (100 a 160, 230)
+            var itemRetorno = ListaRetornoLr().Where(filtro.ContemCodigo).LastOrDefault();
             return itemRetorno != null ? itemRetorno.Mensagem : string.Empty;
         }
 

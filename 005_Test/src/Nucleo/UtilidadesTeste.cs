@@ -23,6 +23,13 @@ namespace Test.Nucleo
         }
 
         [TestMethod()]
+        public void TestGerarQueryString()
+        {
+            var query = new System.Collections.Specialized.NameValueCollection { { "tid", "T1" }, { "free", "a&b c" } };
+            Assert.AreEqual("tid=T1&free=a%26b+c", Utilidades.GerarQueryString(query));
+        }
+
+        [TestMethod()]
         [ExpectedException(typeof(KeyNotFoundException))]
         public void TestObterPropriedadesEValoresDeObjetoPropInvalida()
         {

@@ -58,6 +58,21 @@ namespace Test.Redecard
         }
 
         [TestMethod()]
+        public void TesteFormataMoedaParaForm_CulturaComPontoDecimal()
+        {
+            var cultura = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("en-US");
+            try
+            {
+                Assert.AreEqual("0000001050", RedecardUtilidades.FormataMoedaParaForm(10.5M));
+            }
+            finally
+            {
+                System.Threading.Thread.CurrentThread.CurrentCulture = cultura;
+            }
+        }
+
+        [TestMethod()]
         public void TesteFormataValor_ValorGrande()
         {
             Assert.AreEqual("999999", Utilidades.FormatarValorMoedaParaFormulario(9999.99M));
