@@ -29,7 +29,7 @@ namespace VISAVBV
             query.Add("tid", _respostaVisa.NumeroTransacao);
 
 
-            query.Add("URLRetornoVisa", HttpUtility.UrlEncode(_configuracaoVisaVBV.UrlRetornoVisa));
+            query.Add("URLRetornoVisa", _configuracaoVisaVBV.UrlRetornoVisa);
 
             return ObterResultadoReenvio(Utils.RealizarRequisicao(_configuracaoVisaVBV, query));
         }

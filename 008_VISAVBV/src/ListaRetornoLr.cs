@@ -179,7 +179,8 @@ namespace VISAVBV
 
         public static string RecuperaMensagemPorCodigo(int codigo)
         {
-            RetornoLr val = lista.Where(x => x.Chaves.Exists(y => y == codigo)).FirstOrDefault();
+            //A última lista que contém o código é a mais específica (100 a 160, 230)
+            RetornoLr val = lista.Where(x => x.Chaves.Exists(y => y == codigo)).LastOrDefault();
             if (val != null)
                 return val.Mensagem;
             else

@@ -6,13 +6,15 @@ namespace VISAVBV
     {
         public static string GerarTid(ConfiguracaoVisaVBV configuracaoVisaVBV)
         {
+            DateTime agora = DateTime.Now;
+
             return FormataAfiliacaoVisa(configuracaoVisaVBV.Afiliacao) +
 
-                   RecuperaUltimoDigitoDoAno(DateTime.Now) +
+                   RecuperaUltimoDigitoDoAno(agora) +
 
-                   RecuperaDataJuliana(DateTime.Now) +
+                   RecuperaDataJuliana(agora) +
 
-                   RecuperaHorarioFormatoVisa(DateTime.Now) +
+                   RecuperaHorarioFormatoVisa(agora) +
 
                    configuracaoVisaVBV.FormaPagamento + configuracaoVisaVBV.QuantidadeParcelas;
         }

@@ -31,7 +31,7 @@ namespace VISAVBV
             {
                 stb.Append(key);
                 stb.Append("=");
-                stb.Append(query[key]);
+                stb.Append(HttpUtility.UrlEncode(query[key]));
                 stb.Append("&");
             }
 

@@ -1,5 +1,4 @@
 using System;
-using System.Globalization;
 
 namespace VisaVBV
 {
@@ -12,8 +11,7 @@ namespace VisaVBV
 
         static private String RecuperaDataJuliana()
         {
-            JulianCalendar jc = new JulianCalendar();
-            return jc.GetDayOfYear(DateTime.Today).ToString().PadLeft(3, '0');
+            return DateTime.Today.DayOfYear.ToString().PadLeft(3, '0');
         }
 
         static private String RecuperaHorarioFormatoVisa(DateTime dateTime)
