@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
 using APIPelnorixGateway.VISA;
 using APIPelnorixGateway;
@@ -51,7 +52,7 @@ namespace TestProject
         [TestMethod]
         public void TesteFormatarPrecoProvenienteDoBanco()
         {
-            Assert.AreEqual<string>("10000", Utilidades.FormatarPreco(Convert.ToDecimal("100,0000")));
+            Assert.AreEqual<string>("10000", Utilidades.FormatarPreco(Convert.ToDecimal("100,0000", new CultureInfo("pt-BR"))));
         }
     }
 }

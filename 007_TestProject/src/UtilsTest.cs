@@ -38,7 +38,7 @@ namespace TestProject
         [TestMethod]
         public void TesteFormatarPrecoProvenienteDoBanco()
         {
-            Assert.AreEqual("10000", VISAVBV.Utils.FormatarPreco(Convert.ToDecimal("100,0000")));
+            Assert.AreEqual("10000", VISAVBV.Utils.FormatarPreco(Convert.ToDecimal("100,0000", new System.Globalization.CultureInfo("pt-BR"))));
         }
     }
 }
