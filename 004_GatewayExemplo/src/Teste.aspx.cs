@@ -18,19 +18,22 @@ namespace Gateway.Exemplo
             try
             {
                 NetworkCredential basicCredential = new NetworkCredential("remetente@correio.example", "SENHA_AQUI");
-                MailMessage msg = new MailMessage();
+                using (MailMessage msg = new MailMessage())
+                {
+                    msg.From = new MailAddress("remetente@correio.example");
+                    msg.To.Add(new MailAddress("destinatario@correio.example"));
+                    msg.Subject = subject;
+                    msg.Body = message;
+                    msg.IsBodyHtml = false;
 
-                msg.From = new MailAddress("remetente@correio.example");
-                msg.To.Add(new MailAddress("destinatario@correio.example"));
-                msg.Subject = subject;
-                msg.Body = message;
-                msg.IsBodyHtml = false;
-
-                SmtpClient client = new SmtpClient("smtp.gmail.com");
-                client.EnableSsl = true;
-                client.UseDefaultCredentials = true;
-                client.Credentials = basicCredential;
-                client.Send(msg);
+                    using (SmtpClient client = new SmtpClient("smtp.gmail.com"))
+                    {
+                        client.EnableSsl = true;
+                        client.UseDefaultCredentials = true;
+                        client.Credentials = basicCredential;
+                        client.Send(msg);
+                    }
+                }
 
                 return true;
             }
