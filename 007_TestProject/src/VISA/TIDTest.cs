@@ -47,6 +47,9 @@ namespace TestProject.VISA
             Assert.AreEqual(20, tid.Length);
             StringAssert.StartsWith(tid, "42115" + DateTime.Now.Year % 10 + TID.RecuperaDataJuliana(DateTime.Now));
             StringAssert.EndsWith(tid, "3012");
+
+            string tidVbv = VisaVBV.TID.GerarTid(new VISAVBV.ConfiguracaoVisaVBV("1023421159", "1", "001", "teste", "VISAVBV", "ID1", "", ""));
+            StringAssert.StartsWith(tidVbv, "42115" + DateTime.Now.Year % 10 + DateTime.Today.DayOfYear.ToString("000"));
         }
     }
 }
