@@ -17,7 +17,8 @@ namespace APIPelnorixGatewayUI.VISA {
 
         internal static string GerarTid(string afiliacao, string parcelas, TipoDeParcelamento tipoDeParcelamento) {
             for (int a = parcelas.Length; a < 3; a++) parcelas = "0" + parcelas;
-            return string.Concat(FormataAfiliacaoVisa(afiliacao), RecuperaUltimoDigitoDoAno(System.DateTime.Now), RecuperaDataJuliana(System.DateTime.Now), RecuperaHorarioFormatoVisa(System.DateTime.Now), (int)tipoDeParcelamento, parcelas);
+            var agora = System.DateTime.Now;
+            return string.Concat(FormataAfiliacaoVisa(afiliacao), RecuperaUltimoDigitoDoAno(agora), RecuperaDataJuliana(agora), RecuperaHorarioFormatoVisa(agora), (int)tipoDeParcelamento, parcelas);
         }
 
         internal static string RecuperaDataJuliana(System.DateTime date) {
