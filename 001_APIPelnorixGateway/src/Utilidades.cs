@@ -28,8 +28,7 @@ namespace APIPelnorixGateway
         /// <returns></returns>
         public static string FormatarDamount(decimal price)
         {
-            string valorFormatado = price.ToString("C");
-            return valorFormatado;
+            return price.ToString("C");
         }
 
         public static string GerarQueryString(NameValueCollection query)

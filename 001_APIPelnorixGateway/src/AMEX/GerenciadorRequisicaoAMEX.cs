@@ -76,15 +76,15 @@ namespace APIPelnorixGateway.AMEX
 
         #region Métodos privados
         [Obsolete("O método não está funcionando corretamente com o ambiente da pelnorix")]
-        private APIPelnorixGateway.AMEX.Respostas.RespostaCapturaAMEX RealizarRequisicaoCaptura(RespostaAMEX respostaAmex)
+        private RespostaCapturaAMEX RealizarRequisicaoCaptura(RespostaAMEX respostaAmex)
         {
             //Obtem o NameValueCollection passando como parâmetro configuracaoAMEX, ambiente, modulo, numero do pedido, numero do captura pedida
             System.Collections.Specialized.NameValueCollection nameValueCollection = new System.Collections.Specialized.NameValueCollection();
 
             //Parâmetros
             nameValueCollection.Add("identificacao", _configuracaoAMEX.Identificacao);
-            nameValueCollection.Add("ambiente", (_configuracaoAMEX.Ambiente.ToString()));
-            nameValueCollection.Add("modulo", "AMEX");
+            nameValueCollection.Add("ambiente", _configuracaoAMEX.Ambiente.ToString());
+            nameValueCollection.Add("modulo", Modulos.AMEX);
             nameValueCollection.Add("operacao", "Captura");
             nameValueCollection.Add("MerchTxnRef", respostaAmex.NumeroOrdem);
             nameValueCollection.Add("TransactionNo", respostaAmex.NumeroTransacao);
@@ -122,12 +122,12 @@ namespace APIPelnorixGateway.AMEX
             respostaCapturaAMEX.Cartao = Utilidades.ObterValorCampoRetorno(fonte, "Card");
             respostaCapturaAMEX.CodigoRetornoTransacao = Utilidades.ObterValorCampoRetorno(fonte, "TxnResponseCode");
             respostaCapturaAMEX.IdEstabelecimento = Utilidades.ObterValorCampoRetorno(fonte, "Merchant");
-            respostaCapturaAMEX.MensagemErroTransacao = Utilidades.ObterValorCampoRetorno(fonte, "Message"); ;
+            respostaCapturaAMEX.MensagemErroTransacao = Utilidades.ObterValorCampoRetorno(fonte, "Message");
             respostaCapturaAMEX.Montante = Utilidades.ObterValorCampoRetorno(fonte, "Amount");
-            respostaCapturaAMEX.NumeroAutorizacao = Utilidades.ObterValorCampoRetorno(fonte, "AuthorizeId"); ;
-            respostaCapturaAMEX.NumeroBatch = Utilidades.ObterValorCampoRetorno(fonte, "BatchNo"); ;
+            respostaCapturaAMEX.NumeroAutorizacao = Utilidades.ObterValorCampoRetorno(fonte, "AuthorizeId");
+            respostaCapturaAMEX.NumeroBatch = Utilidades.ObterValorCampoRetorno(fonte, "BatchNo");
             respostaCapturaAMEX.NumeroOrdem = Utilidades.ObterValorCampoRetorno(fonte, "MerchTxnRef");
-            respostaCapturaAMEX.NumeroRecibo = Utilidades.ObterValorCampoRetorno(fonte, "ReceiptNo"); ;
+            respostaCapturaAMEX.NumeroRecibo = Utilidades.ObterValorCampoRetorno(fonte, "ReceiptNo");
             respostaCapturaAMEX.NumeroTransacao = Utilidades.ObterValorCampoRetorno(fonte, "TransactionNo");
             respostaCapturaAMEX.Valorcapturado = Utilidades.ObterValorCampoRetorno(fonte, "CapturedAmount");
             respostaCapturaAMEX.ValorPendenteCaptura = Utilidades.ObterValorCampoRetorno(fonte, "RefundedAmount");

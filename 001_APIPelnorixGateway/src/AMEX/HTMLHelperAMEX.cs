@@ -21,7 +21,7 @@ namespace APIPelnorixGateway.AMEX
 		/// Renderiza um form para acesso aos gráficos para pagamento pela AMEX.
 		/// </summary>
 		/// <param name="ConfiguracaoAMEX">Configuração referente ao Estabelecimento, deverá ser informado pelo caller</param>
-		/// <param name="Preco">Preço do Produto no padrão ddddcc, dddd = DieBeforeDecimalPoint, cc = Cents</param>
+		/// <param name="Preco">Preço do Produto no padrão ddddcc, dddd = DigitsBeforeDecimalPoint, cc = Cents</param>
         public static string RenderizarForm(ConfiguracaoAMEX configuracaoAmex, int quantidadeParcelas, string numeroOrdem, decimal preco)
         {
             return MontarFormBasico(configuracaoAmex, quantidadeParcelas, numeroOrdem, preco).Render();
@@ -31,7 +31,7 @@ namespace APIPelnorixGateway.AMEX
         /// Renderiza um form para acesso aos gráficos para pagamento pela AMEX com a imagem do meio de pagamento e o campo livre.
         /// </summary>
         /// <param name="ConfiguracaoAMEX">Configuração referente ao Estabelecimento, deverá ser informado pelo caller</param>
-        /// <param name="Preco">Preço do Produto no padrão ddddcc, dddd = DieBeforeDecimalPoint, cc = Cents</param>
+        /// <param name="Preco">Preço do Produto no padrão ddddcc, dddd = DigitsBeforeDecimalPoint, cc = Cents</param>
         public static string RenderizarForm(ConfiguracaoAMEX configuracaoAmex, int quantidadeParcelas, string numeroOrdem, decimal preco, string imagePath, string campoLivre)
         {
             HTMLHelper.Form htmlForm = MontarFormBasico(configuracaoAmex, quantidadeParcelas, numeroOrdem, preco);

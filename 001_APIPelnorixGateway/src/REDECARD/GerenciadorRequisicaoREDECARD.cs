@@ -68,7 +68,7 @@ namespace APIPelnorixGateway.REDECARD
         {
             string qtdParcela = quantidadeParcelas.ToString();
 
-            for (int i = qtdParcela.Length; qtdParcela.Length < 2; i++)
+            while (qtdParcela.Length < 2)
                 qtdParcela = "0" + qtdParcela;
 
             NameValueCollection query = new NameValueCollection();

@@ -1,4 +1,3 @@
-using System;
 using APIPelnorixGateway.HTMLHelper;
 
 namespace APIPelnorixGateway.REDECARD
@@ -18,7 +17,7 @@ namespace APIPelnorixGateway.REDECARD
 
             string quantidadeParcelasInicial = quantidadeParcelas.ToString();
 
-            for (int k = quantidadeParcelasInicial.Length; quantidadeParcelasInicial.Length < 2; k++)
+            while (quantidadeParcelasInicial.Length < 2)
                 quantidadeParcelasInicial = "0" + quantidadeParcelasInicial;
 
             //Cria-se o form
@@ -31,7 +30,7 @@ namespace APIPelnorixGateway.REDECARD
             form.AddControl(new InputHidden("ambiente", configuracaoREDECARD.Ambiente.ToString()));
 
             //Campo modulo
-            form.AddControl(new InputHidden("modulo", "REDECARD"));
+            form.AddControl(new InputHidden("modulo", Modulos.REDECARD));
 
             //Campo operação
             form.AddControl(new InputHidden("operacao", "Pagamento"));
@@ -49,13 +48,13 @@ namespace APIPelnorixGateway.REDECARD
             form.AddControl(new InputHidden("parcelas", quantidadeParcelasInicial));
 
             //Campo juros
-            form.AddControl(new InputHidden("juros", Convert.ToString(tipoJuros.ToString())));
+            form.AddControl(new InputHidden("juros", tipoJuros.ToString()));
 
             //Campo Bandeira
-            if (bandeira == "MASTERCARD")
-                form.AddControl(new InputHidden("PAX1", "MASTERCARD"));
+            if (bandeira == Bandeiras.MASTERCARD)
+                form.AddControl(new InputHidden("PAX1", Bandeiras.MASTERCARD));
             else
-                form.AddControl(new InputHidden("PAX1", "DINERS"));
+                form.AddControl(new InputHidden("PAX1", Bandeiras.DINERS));
 
             return form;
 

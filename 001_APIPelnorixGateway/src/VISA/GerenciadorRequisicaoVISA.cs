@@ -46,8 +46,8 @@ namespace APIPelnorixGateway.VISA
 
             //Parâmetros
             nameValueCollection.Add("identificacao", _configuracaoVisaVBV.Identificacao);
-            nameValueCollection.Add("ambiente", (_configuracaoVisaVBV.Ambiente.ToString()));
-            nameValueCollection.Add("modulo", "VISAVBV");
+            nameValueCollection.Add("ambiente", _configuracaoVisaVBV.Ambiente.ToString());
+            nameValueCollection.Add("modulo", Modulos.VISAVBV);
             nameValueCollection.Add("operacao", "Retorno");
             nameValueCollection.Add("tid", _respostaVisa.NumeroTransacao);
             nameValueCollection.Add("URLRetornoVisa", _configuracaoVisaVBV.UrlRetornoVisa);
@@ -67,14 +67,14 @@ namespace APIPelnorixGateway.VISA
 
             //Parâmetros
             nameValueCollection.Add("tid", respostaRequisicaoReenvio.NumeroTransacao);
-            nameValueCollection.Add("ambiente", (_configuracaoVisaVBV.Ambiente.ToString()));
-            nameValueCollection.Add("modulo", "VISAVBV");
+            nameValueCollection.Add("ambiente", _configuracaoVisaVBV.Ambiente.ToString());
+            nameValueCollection.Add("modulo", Modulos.VISAVBV);
             nameValueCollection.Add("Operacao", "Captura");
             nameValueCollection.Add("free", respostaRequisicaoReenvio.CampoLivre);
             nameValueCollection.Add("identificacao", _configuracaoVisaVBV.Identificacao);
 
             //Efetua a requisição para a componente MMPG
-            return RealizarRequisicaoCapturaVISA(Configuracao.URLCOMPONENTEPELNORIX.ToString() + '?' + Utilidades.GerarQueryString(nameValueCollection));
+            return RealizarRequisicaoCapturaVISA(Configuracao.URLCOMPONENTEPELNORIX + '?' + Utilidades.GerarQueryString(nameValueCollection));
         }
 
 

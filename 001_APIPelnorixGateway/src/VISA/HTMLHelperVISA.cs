@@ -1,7 +1,5 @@
 using System;
-using System.Web.UI;
 using APIPelnorixGateway.HTMLHelper;
-using APIPelnorixGateway.VISA;
 
 
 namespace APIPelnorixGateway.VISA
@@ -70,7 +68,7 @@ namespace APIPelnorixGateway.VISA
                 
             form.AddControl(new InputHidden("identificacao", configuracaoVisaVBV.Identificacao));
             form.AddControl(new InputHidden("ambiente", configuracaoVisaVBV.Ambiente.ToString()));
-            form.AddControl(new InputHidden("modulo", "VISAVBV"));
+            form.AddControl(new InputHidden("modulo", Modulos.VISAVBV));
             form.AddControl(new InputHidden("operacao", "Pagamento"));
             form.AddControl(new InputHidden("tid",
                 TID.GerarTid(configuracaoVisaVBV, quantidadeParcelas)));

@@ -9,10 +9,10 @@ namespace APIPelnorixGateway.VISA
     {
         public static string GerarTid(ConfiguracaoVISA configuracaoVisaVBV, int quantidadeParcelas)
         {
-            string quantidadeParcelasCompSeisDigitos = quantidadeParcelas.ToString();
+            string quantidadeParcelasComTresDigitos = quantidadeParcelas.ToString();
 
-            for (int k = quantidadeParcelasCompSeisDigitos.Length; k < 3; k++)
-                quantidadeParcelasCompSeisDigitos = "0" + quantidadeParcelasCompSeisDigitos;
+            for (int k = quantidadeParcelasComTresDigitos.Length; k < 3; k++)
+                quantidadeParcelasComTresDigitos = "0" + quantidadeParcelasComTresDigitos;
 
             DateTime agora = DateTime.Now;
 
@@ -21,7 +21,7 @@ namespace APIPelnorixGateway.VISA
                    RecuperaDataJuliana(agora) +                             //3 + 
                    RecuperaHorarioFormatoVisa(agora) +                      //7 + 
                    Convert.ToInt32(configuracaoVisaVBV.FormaPagamento) +    //1 + 
-                   quantidadeParcelasCompSeisDigitos;                       //3 = 20 digitos
+                   quantidadeParcelasComTresDigitos;                        //3 = 20 digitos
         }
 
         /// <summary>

@@ -155,7 +155,7 @@ namespace APIPelnorixGateway.REDECARD.Respostas
         /// passados
         /// </summary>
         /// <param name="codigoAutorizacao">Código de autorização REDECARD que identifica a autorização da transacao, fornecida pela Autorizadora REDECARD em formato ASCII no ato da autorização da transação</param>
-        /// <param name="comprovanteRenda">Número do comprovante de Venda REDECARD,  atribuído pela REDECARD para identificar cada transação REDECARD</param>
+        /// <param name="comprovanteVenda">Número do comprovante de Venda REDECARD,  atribuído pela REDECARD para identificar cada transação REDECARD</param>
         /// <param name="numeroSequencialUnico">Número sequencial único atribuído pelo Internet Lojista</param>
         /// <param name="dataTransacao">Data em que foi efetuada a transação no Formato YYYYMMDD</param>
         /// <param name="numeroAutenticacao">Retornado das operações de autenticação ou tentativa de autenticação, contém o número de autenticação devolvida na transação.</param>
@@ -164,10 +164,10 @@ namespace APIPelnorixGateway.REDECARD.Respostas
         /// <param name="numeroPedido">Número do Pedido gerado para a Loja</param>
         /// <param name="statusTransacao">Status da Transação</param>
         /// <param name="campoLivre">Campo livre passado no momento da transcao inicial separados por um '-' caso existam mais do que 1</param>
-        public RespostaREDECARD(string codigoAutorizacao, string comprovanteRenda, string numeroSequencialUnico, string dataTransacao, string numeroAutenticacao, string codigoRetorno, string mensagemRetorno, string numeroPedido, string statusTransacao, string campoLivre)
+        public RespostaREDECARD(string codigoAutorizacao, string comprovanteVenda, string numeroSequencialUnico, string dataTransacao, string numeroAutenticacao, string codigoRetorno, string mensagemRetorno, string numeroPedido, string statusTransacao, string campoLivre)
         {
             this.CodigoAutorizacao  = codigoAutorizacao;
-            this.comprovanteVenda = comprovanteRenda;
+            this.comprovanteVenda = comprovanteVenda;
             this.NumeroSequencialUnico = numeroSequencialUnico;
             this.DataTransacao = dataTransacao;
             this.numeroAutenticacao = numeroAutenticacao;
