@@ -60,10 +60,8 @@ namespace APIPelnorixGatewayUI.Nucleo
         public static string GerarQueryString(NameValueCollection query)
         {
             StringBuilder queryBuilder = new StringBuilder();
-            string key;
-            foreach (string keykv in query.AllKeys)
+            foreach (string key in query.AllKeys)
             {
-                key = keykv;
                 queryBuilder.Append(key);
                 queryBuilder.Append("=");
                 queryBuilder.Append(HttpUtility.UrlEncode(query[key]));
@@ -93,9 +91,6 @@ namespace APIPelnorixGatewayUI.Nucleo
             StreamReader streamRead = new StreamReader(streamReceive);
             string retorno = streamRead.ReadToEnd();
             streamRead.Close();
-            httpWReq = null;
-            postData = null;
-            response = null;
             return retorno;
         }
 
@@ -105,10 +100,10 @@ namespace APIPelnorixGatewayUI.Nucleo
             httpWReq.Method = "GET";
             httpWReq.Timeout = 120000;
             WebResponse response = httpWReq.GetResponse();
-            StreamReader resutado = new StreamReader(response.GetResponseStream());
-            var retorno = resutado.ReadToEnd();
+            StreamReader resultado = new StreamReader(response.GetResponseStream());
+            var retorno = resultado.ReadToEnd();
             response.Close();
-            resutado.Close();
+            resultado.Close();
             return retorno;
         }
 

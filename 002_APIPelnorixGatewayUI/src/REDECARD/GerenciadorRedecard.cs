@@ -178,8 +178,7 @@ namespace APIPelnorixGatewayUI.REDECARD
 
 
                 string p = RedecardUtilidades.PesquisarQueryString(queryRequest, "P");
-                int tamanhoPArg = p.Length;
-                for (; p.Length < 2; tamanhoPArg++) p = "0" + p;
+                while (p.Length < 2) p = "0" + p;
 
                 NameValueCollection query = new NameValueCollection {
                     

@@ -113,9 +113,8 @@ namespace APIPelnorixGatewayUI.REDECARD
         {
             get {
                 string campoLivre = System.Web.HttpUtility.UrlEncode("V-" + Valor + "_O-0" + (int)OrigemTransacao + "_P-" + Parcelas);
-                string buffer = campoLivre;
                 base.CampoLivre = campoLivre;
-                return buffer; 
+                return campoLivre;
             }
         }
 

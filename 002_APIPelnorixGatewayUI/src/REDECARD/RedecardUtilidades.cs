@@ -21,7 +21,7 @@ namespace APIPelnorixGatewayUI.REDECARD
         internal static string FormataMoedaParaConfirmacao(decimal currency)
         {
             string c = FormataMoeda(currency, 3);
-            c = c.Insert((c.Length - 2), ".");
+            c = c.Insert(c.Length - 2, ".");
             return c;
         }
 

@@ -24,8 +24,7 @@ namespace APIPelnorixGatewayUI.VISA {
         internal static string RecuperaDataJuliana(System.DateTime date) {
             System.DateTime data = new System.DateTime(date.Year, 1, 1);
             var diasCorridos = (date.Date.AddDays(1) - data).Days.ToString();
-            int a = diasCorridos.Length;
-            for (; a < 3; a++) diasCorridos = "0" + diasCorridos;
+            for (int a = diasCorridos.Length; a < 3; a++) diasCorridos = "0" + diasCorridos;
             return diasCorridos;
         }
 
@@ -62,14 +61,6 @@ namespace APIPelnorixGatewayUI.VISA {
         }
 
         internal static List<RetornoLr> lista;
-        private sealed class FiltroCodigo {
-            public int codigo;
-            public FiltroCodigo() {
-            }
-
-            public bool ContemCodigo(RetornoLr x) => x.Chaves.Exists(new System.Predicate<int>((int y) => { return y == codigo; }));
-        }
-
         internal static List<RetornoLr> ListaRetornoLr() {
             lista = new List<RetornoLr> {
                 new RetornoLr(new List<int> {0, 11}, "Seu processo de pagamento foi finalizado com sucesso!"),
@@ -105,10 +96,8 @@ namespace APIPelnorixGatewayUI.VISA {
         }
 
         internal static string PegaMensagemTransacao(int codigo) {
-            var filtro = new FiltroCodigo();
-            filtro.codigo = codigo;
             //A última lista que contém o código é a mais específica (100 a 160, 230)
-            var itemRetorno = ListaRetornoLr().Where(filtro.ContemCodigo).LastOrDefault();
+            var itemRetorno = ListaRetornoLr().Where(x => x.Chaves.Exists(y => y == codigo)).LastOrDefault();
             return itemRetorno != null ? itemRetorno.Mensagem : string.Empty;
         }
 
@@ -117,8 +106,7 @@ namespace APIPelnorixGatewayUI.VISA {
         }
 
         public static string FormatarValorCampoFormatado(decimal price) {
-            string newprice = price.ToString("C");
-            return newprice;
+            return price.ToString("C");
         }
     }
 }
