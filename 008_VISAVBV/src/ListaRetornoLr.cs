@@ -180,9 +180,9 @@ namespace VISAVBV
         public static string RecuperaMensagemPorCodigo(int codigo)
         {
             //A última lista que contém o código é a mais específica (100 a 160, 230)
-            RetornoLr val = lista.Where(x => x.Chaves.Exists(y => y == codigo)).LastOrDefault();
-            if (val != null)
-                return val.Mensagem;
+            RetornoLr retorno = lista.Where(x => x.Chaves.Exists(y => y == codigo)).LastOrDefault();
+            if (retorno != null)
+                return retorno.Mensagem;
             else
                 return string.Empty;
         }

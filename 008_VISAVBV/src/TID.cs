@@ -23,9 +23,9 @@ namespace VISAVBV
         {
 
 
-            DateTime temp = new DateTime(date.Year, 1, 1);
+            DateTime primeiroDiaDoAno = new DateTime(date.Year, 1, 1);
 
-            string dayOfYear = (date.Date.AddDays(1) - temp).Days.ToString();
+            string dayOfYear = (date.Date.AddDays(1) - primeiroDiaDoAno).Days.ToString();
 
             for (int i = dayOfYear.Length; i < 3; i++)
                 dayOfYear = "0" + dayOfYear;

@@ -19,8 +19,7 @@ namespace VISAVBV
 
         public static string FormatarDamount(decimal price)
         {
-            var d = price.ToString("C");
-            return d;
+            return price.ToString("C");
         }
 
         public static string GerarQueryString(NameValueCollection query)
@@ -60,10 +59,6 @@ namespace VISAVBV
 
             string resultado = reader.ReadToEnd();
             reader.Close();
-            request = null;
-            requestStream = null;
-            resposta = null;
-
 
             return resultado;
         }
@@ -95,20 +90,20 @@ namespace VISAVBV
             if (CaseSensitive)
             {
                 ini = fonte.IndexOf(delimitadorInicial);
-                if (ini == (-1)) return "";
+                if (ini == -1) return "";
                 fim = fonte.IndexOf(delimitadorFinal, ini + delimitadorInicial.Length);
             }
             else
             {
                 string fonteLower = fonte.ToLower();
                 ini = fonteLower.IndexOf(delimitadorInicial.ToLower());
-                if (ini == (-1)) return "";
+                if (ini == -1) return "";
                 fim = fonteLower.IndexOf(delimitadorFinal.ToLower(), ini + delimitadorInicial.Length);
             }
-            if (permititDelimitadorFinalAusente && fim == (-1))
+            if (permititDelimitadorFinalAusente && fim == -1)
                 return fonte.Substring(ini + delimitadorInicial.Length);
-            else if (ini > (-1) && fim > 1)
-                return fonte.Substring(ini + delimitadorInicial.Length, (fim - ini) - delimitadorInicial.Length);
+            else if (ini > -1 && fim > 1)
+                return fonte.Substring(ini + delimitadorInicial.Length, fim - ini - delimitadorInicial.Length);
             else return "";
         }
     }
