@@ -14,12 +14,12 @@ namespace Gateway.Exemplo
             Response.Write(redeCard.RenderizarFormulario());
             Response.Write("<br>");
 
-            APIPelnorixGatewayUI.AMEX.Amex amex = new APIPelnorixGatewayUI.AMEX.Amex(this, AmexUtilidades.FormatarPreco(100), "001");
+            Amex amex = new Amex(this, AmexUtilidades.FormatarPreco(100), "001");
             Response.Write(amex.RenderizarFormulario());
             Response.Write("<br>");
 
-            APIPelnorixGatewayUI.VISA.Visa visa = new APIPelnorixGatewayUI.VISA.Visa(this,VisaUtilidades.FormatarValor(100),
-                                                                              VisaUtilidades.FormatarValorCampoFormatado(100), "02", "CPF: 000.000.000-00");
+            Visa visa = new Visa(this, VisaUtilidades.FormatarValor(100),
+                                 VisaUtilidades.FormatarValorCampoFormatado(100), "02", "CPF: 000.000.000-00");
             Response.Write(visa.RenderizarFormulario());                                                                 
         }
     }

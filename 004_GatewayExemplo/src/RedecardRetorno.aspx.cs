@@ -8,18 +8,18 @@ namespace Gateway.Exemplo
     {
         protected void Page_Load(object sender, EventArgs e)
         {
-            GerenciadorRedecard gr = new GerenciadorRedecard(HttpContext.Current);
+            GerenciadorRedecard gerenciador = new GerenciadorRedecard(HttpContext.Current);
 
-            CorreioGmail.EnviarEmail("DebugMastercard", gr.RealizarCaptura().ToString());
+            CorreioGmail.EnviarEmail("DebugMastercard", gerenciador.RealizarCaptura().ToString());
 
-            if (gr.EstaAprovada)
+            if (gerenciador.EstaAprovada)
             {
-                hypComprovante.NavigateUrl = gr.UrlDoComprovante(IdiomaDoSite.Portugues, true);
+                hypComprovante.NavigateUrl = gerenciador.UrlDoComprovante(IdiomaDoSite.Portugues, true);
                 hypComprovante.Visible = true;
             }
             else
             {
-                hypComprovante.Text = HttpUtility.HtmlEncode(gr.MensagemRetornoTransacao);
+                hypComprovante.Text = HttpUtility.HtmlEncode(gerenciador.MensagemRetornoTransacao);
             }
         }
     }

@@ -14,16 +14,16 @@ namespace Gateway.Exemplo
     {
         protected void Page_Load(object sender, EventArgs e)
         {
-            GerenciadorVISA vs = new GerenciadorVISA(HttpContext.Current);
+            GerenciadorVISA gerenciador = new GerenciadorVISA(HttpContext.Current);
 
-            if (vs.EstaAprovada)
+            if (gerenciador.EstaAprovada)
             {
-                Response.Write(HttpUtility.HtmlEncode(vs.CodigoRespostaTransacao));
-                Response.Write(HttpUtility.HtmlEncode(vs.CodigoTransacao));
-                Response.Write(HttpUtility.HtmlEncode(vs.RespostaTransacao));
+                Response.Write(HttpUtility.HtmlEncode(gerenciador.CodigoRespostaTransacao));
+                Response.Write(HttpUtility.HtmlEncode(gerenciador.CodigoTransacao));
+                Response.Write(HttpUtility.HtmlEncode(gerenciador.RespostaTransacao));
             }
 
-            if (!vs.RealizarCaptura()) // Caso a transação não tenha retornado com status de aprovada da Visa, a página deve tomar uma decisão aqui.
+            if (!gerenciador.RealizarCaptura()) // Caso a transação não tenha retornado com status de aprovada da Visa, a página deve tomar uma decisão aqui.
             {
                 // Caso a transação não tenha sido aprovada, Direcione o usuário aqui, há um quadro disponibilizado por ela, ao cliente, para soluções de bugs sugeridas para despreender tempo na mesma. 
             }

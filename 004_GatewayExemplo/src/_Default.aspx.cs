@@ -15,7 +15,7 @@ namespace Gateway.Exemplo
             // Criação do número do pedido = 3 números em sequência aleatória
             // O número do pedido deve ser obrigatoriamente um número único para cada cartão
             Random aleatorio = new Random();
-            Mastercard.NumeroDoPedido = 1.ToString() + aleatorio.Next(10) + aleatorio.Next(10);
+            Mastercard.NumeroDoPedido = "1" + aleatorio.Next(10) + aleatorio.Next(10);
 
             // Formatação do valor da forma em que a redecard necessita.
             Mastercard.Valor = RedecardUtilidades.FormataMoedaParaForm(Convert.ToDecimal("1,00"));

@@ -18,10 +18,10 @@ Public Class AmexRetorno
         ' their markup text unchanged.
         If GerenciadorAmex.EstaAprovada Then
             ' Each value is HTML-encoded and appended after the label's existing text.
-            lblNumeroDaFatura.Text &= HttpUtility.HtmlEncode(Convert.ToString(GerenciadorAmex.NumeroDaFatura))
-            lblMontante.Text &= HttpUtility.HtmlEncode(Convert.ToString(GerenciadorAmex.Montante))
-            lblCampoLivre.Text &= HttpUtility.HtmlEncode(Convert.ToString(GerenciadorAmex.CampoLivre))
-            lblMensagem.Text &= HttpUtility.HtmlEncode(Convert.ToString(GerenciadorAmex.MensagemRetorno))
+            lblNumeroDaFatura.Text &= HttpUtility.HtmlEncode(GerenciadorAmex.NumeroDaFatura)
+            lblMontante.Text &= HttpUtility.HtmlEncode(GerenciadorAmex.Montante)
+            lblCampoLivre.Text &= HttpUtility.HtmlEncode(GerenciadorAmex.CampoLivre)
+            lblMensagem.Text &= HttpUtility.HtmlEncode(GerenciadorAmex.MensagemRetorno)
         End If
 
     End Sub

@@ -21,7 +21,7 @@ Public Class RedecardRetorno
         Else
             ' When the transaction is not approved, the link's text shows the encoded gateway
             ' message instead of a receipt.
-            Me.hypComprovante.Text = HttpUtility.HtmlEncode(Convert.ToString(GerenciadorRedecard.MensagemRetornoTransacao))
+            Me.hypComprovante.Text = HttpUtility.HtmlEncode(GerenciadorRedecard.MensagemRetornoTransacao)
         End If
 
     End Sub

@@ -13,9 +13,9 @@ Public Class VisaRetorno
 
             ' The three values are encoded and written back to back with no separator, ahead of
             ' the page markup.
-            Response.Write(HttpUtility.HtmlEncode(Convert.ToString(GerenciadorVisa.CodigoRespostaTransacao)))
-            Response.Write(HttpUtility.HtmlEncode(Convert.ToString(GerenciadorVisa.CodigoTransacao)))
-            Response.Write(HttpUtility.HtmlEncode(Convert.ToString(GerenciadorVisa.RespostaTransacao)))
+            Response.Write(HttpUtility.HtmlEncode(GerenciadorVisa.CodigoRespostaTransacao))
+            Response.Write(HttpUtility.HtmlEncode(GerenciadorVisa.CodigoTransacao))
+            Response.Write(HttpUtility.HtmlEncode(GerenciadorVisa.RespostaTransacao))
 
         End If
 
