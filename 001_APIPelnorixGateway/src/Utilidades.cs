@@ -120,7 +120,7 @@ namespace APIPelnorixGateway
             return ExtrairString(fonte, delimitadorInicial, delimitadorFinal, false, false);
         }
 
-        private static string ExtrairString(string fonte, string delimitadorInicial, string delimitadorFinal, bool CaseSensitive, bool permititDelimitadorFinalAusente)
+        private static string ExtrairString(string fonte, string delimitadorInicial, string delimitadorFinal, bool CaseSensitive, bool permitirDelimitadorFinalAusente)
         {
             if (String.IsNullOrEmpty(fonte)) return "";
 
@@ -146,7 +146,7 @@ namespace APIPelnorixGateway
                 nPosFim = strBuscaLower.IndexOf(delimitadorFinal.ToLower(), nPosIni + delimitadorInicial.Length);
             }
 
-            if (permititDelimitadorFinalAusente && nPosFim == -1)
+            if (permitirDelimitadorFinalAusente && nPosFim == -1)
                 return fonte.Substring(nPosIni + delimitadorInicial.Length);
             else if (nPosIni > -1 && nPosFim > 1)
                 return fonte.Substring(nPosIni + delimitadorInicial.Length, nPosFim - nPosIni - delimitadorInicial.Length);

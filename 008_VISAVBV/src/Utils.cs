@@ -83,7 +83,7 @@ namespace VISAVBV
             return ExtrairString(fonte, delimitadorInicial, delimitadorFinal, false, false);
         }
 
-        private static string ExtrairString(String fonte, string delimitadorInicial, string delimitadorFinal, bool CaseSensitive, bool permititDelimitadorFinalAusente)
+        private static string ExtrairString(String fonte, string delimitadorInicial, string delimitadorFinal, bool CaseSensitive, bool permitirDelimitadorFinalAusente)
         {
             if (String.IsNullOrEmpty(fonte)) return "";
             int ini, fim;
@@ -100,7 +100,7 @@ namespace VISAVBV
                 if (ini == -1) return "";
                 fim = fonteLower.IndexOf(delimitadorFinal.ToLower(), ini + delimitadorInicial.Length);
             }
-            if (permititDelimitadorFinalAusente && fim == -1)
+            if (permitirDelimitadorFinalAusente && fim == -1)
                 return fonte.Substring(ini + delimitadorInicial.Length);
             else if (ini > -1 && fim > 1)
                 return fonte.Substring(ini + delimitadorInicial.Length, fim - ini - delimitadorInicial.Length);

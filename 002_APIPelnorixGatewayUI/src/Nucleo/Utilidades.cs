@@ -112,7 +112,7 @@ namespace APIPelnorixGatewayUI.Nucleo
             return ExtrairString(fonte, delimitadorInicial, delimitadorFinal, false, false);
         }
 
-        private static string ExtrairString(string fonte, string delimitadorInicial, string delimitadorFinal, bool CaseSensitive, bool permititDelimitadorFinalAusente)
+        private static string ExtrairString(string fonte, string delimitadorInicial, string delimitadorFinal, bool CaseSensitive, bool permitirDelimitadorFinalAusente)
         {
             // Declaração de variáveis
 
@@ -142,7 +142,7 @@ namespace APIPelnorixGatewayUI.Nucleo
                 j = fonteLower.IndexOf(delimitadorFinal.ToLower(), i + delimitadorInicial.Length);
             }
 
-            if (permititDelimitadorFinalAusente && j == -1)
+            if (permitirDelimitadorFinalAusente && j == -1)
                 return fonte.Substring(i + delimitadorInicial.Length);
             else
             {

@@ -20,9 +20,9 @@ namespace APIPelnorixGatewayUI.REDECARD
 
         internal static string FormataMoedaParaConfirmacao(decimal currency)
         {
-            string c = FormataMoeda(currency, 3);
-            c = c.Insert(c.Length - 2, ".");
-            return c;
+            string valor = FormataMoeda(currency, 3);
+            valor = valor.Insert(valor.Length - 2, ".");
+            return valor;
         }
 
         internal static string FormataMoeda(decimal currency, int tamanhoCampo)
